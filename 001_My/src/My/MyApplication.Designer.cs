@@ -1,0 +1,12 @@
+using Microsoft.VisualBasic.ApplicationServices;
+using System.CodeDom.Compiler;
+using System.ComponentModel;
+
+namespace My {
+	[EditorBrowsable(EditorBrowsableState.Never)]
+	[GeneratedCode("MyTemplate", "8.0.0.0")]
+	internal class MyApplication : ApplicationBase {
+		public MyApplication() {
+		}
+	}
+}
