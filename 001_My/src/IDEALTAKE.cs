@@ -30,7 +30,7 @@ public class IDEALTAKE: Form {
       sb.Parent = this;
       sb.Text = "Prêt";
       
-      String cs="Server=dbserver.example;Database=TEST03_SERVER;User ID=IDEALTAKE;Password=YOUR_PASSWORD;Pooling=false";
+      String cs=Environment.GetEnvironmentVariable("IDEALTAKE_CONNECTION") ?? "Server=dbserver.example;Database=TEST03_SERVER;User ID=IDEALTAKE;Password=YOUR_PASSWORD;Pooling=false";
       MySqlConnection myConnection = new MySqlConnection(cs);
       
       lb.Text = "";

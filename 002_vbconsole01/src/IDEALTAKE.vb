@@ -21,7 +21,7 @@ Public Class IDEALTAKE
         status.Text = "Prêt"
 
         'Connection
-        Dim str As String = "Server=192.168.1.51;Database=TEST03_SERVER;User ID=app_user;Password=<PASSWORD>;Pooling=false"
+        Dim str As String = If(Environment.GetEnvironmentVariable("IDEALTAKE_CONNECTION"), "Server=192.168.1.51;Database=TEST03_SERVER;User ID=app_user;Password=<PASSWORD>;Pooling=false")
         Dim connection As MySqlConnection = New MySqlConnection(str)
        
         ' Cleared before the query so values and any error message are appended to empty text,
