@@ -39,14 +39,14 @@ public class IDEALTAKE: Form {
 
              myConnection.Open();
               String req =  "SELECT chrono From  enregistrements;";
-              MySqlCommand cmd_oModif = new MySqlCommand(req,myConnection);
-              MySqlDataReader rdr_oModif = cmd_oModif.ExecuteReader();  
+              MySqlCommand cmd = new MySqlCommand(req,myConnection);
+              MySqlDataReader rdr = cmd.ExecuteReader();  
               // Counts values on the current line; after the 15th a CRLF is appended and the count
               // restarts, so 31 rows give two full lines and one value.
               int ligne = 0;      
-              while (rdr_oModif.Read()){
+              while (rdr.Read()){
                     // Each value keeps a trailing comma, including the last one on a line.
-                    lb.Text +=rdr_oModif.GetString("chrono")+",";
+                    lb.Text +=rdr.GetString("chrono")+",";
                     ligne++;
                     if(ligne==15){
                       lb.Text +="\r\n";
@@ -54,7 +54,7 @@ public class IDEALTAKE: Form {
                     }
               }              
               
-              rdr_oModif.Close();
+              rdr.Close();
       } catch (MySqlException ex) {
               // Database errors are appended after any values already listed.
               lb.Text +="Error: " + ex.ToString()+"\r\n";
